@@ -1,0 +1,30 @@
+Option Compare Text
+Public Class frmWordFuyo
+    '追加ボタンの処理
+    Private Sub btnKettei_Click(sender As Object, e As EventArgs) Handles btnKettei.Click
+        Dim dgv As DataGridViewRow
+
+        For Each dgv In frmSyouhin.dgvMain.SelectedRows
+            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value = IIf(rdoMae.Checked = True, txtWord.Text, "") & frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value & IIf(rdoUshiro.Checked = True, txtWord.Text, "")
+            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Style.ForeColor = Color.OrangeRed
+        Next
+
+    End Sub
+    '除去ボタンの処理
+    Private Sub btnJyokyo_Click(sender As Object, e As EventArgs) Handles btnJyokyo.Click
+        Dim dgv As DataGridViewRow
+
+        For Each dgv In frmSyouhin.dgvMain.SelectedRows
+            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value = Replace(frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value, txtWord.Text, "")
+            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Style.ForeColor = Color.OrangeRed
+        Next
+    End Sub
+    '戻る処理
+    Private Sub btnModoru_Click(sender As Object, e As EventArgs) Handles btnModoru.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmWordFuyo_Load(sender As Object, e As EventArgs) Handles Me.Load
+        lblKen.Text = frmSyouhin.dgvMain.SelectedRows.Count
+    End Sub
+End Class
