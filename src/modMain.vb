@@ -94,6 +94,8 @@ Module modMain
 
     'AES復号化関数
     Public Function Decrypt(ByVal text As String) As String
+        ' An empty value (a first start, or a blank password) has nothing to decrypt.
+        If text = "" Then Return ""
         'AesCryptoServiceProviderオブジェクトの作成
         Dim aes As New System.Security.Cryptography.AesCryptoServiceProvider()
 

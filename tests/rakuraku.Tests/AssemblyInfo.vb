@@ -1,0 +1,2 @@
+<Assembly: NUnit.Framework.Apartment(System.Threading.ApartmentState.STA)>
+<Assembly: NUnit.Framework.NonParallelizable>
