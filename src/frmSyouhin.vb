@@ -321,8 +321,9 @@ Public Class frmSyouhin
     Private Sub dgvMain_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgvMain.CellValidating
         Dim senderGrid = DirectCast(sender, DataGridView)
         If e.RowIndex = senderGrid.NewRowIndex Then Return
-        ' Unchanged cells are skipped, so only real edits are colored and checked.
-        If senderGrid.IsCurrentCellDirty = False Then Return '//高速化策
+        ' Unchanged cells are skipped, so only real edits are colored and checked. Mono never sets
+        ' IsCurrentCellDirty, so the edited text is compared with the cell's value as well.
+        If senderGrid.IsCurrentCellDirty = False And e.FormattedValue.ToString = CStr(senderGrid(e.ColumnIndex, e.RowIndex).FormattedValue) Then Return '//高速化策
         ' Edited cells are marked even when the check below rejects the value.
         senderGrid(e.ColumnIndex, e.RowIndex).Style.ForeColor = Color.OrangeRed
 

@@ -70,15 +70,16 @@ Public Class UI
                 f.DialogResult = If(answers.Count > 0, answers.Dequeue(), If(buttons = MessageBoxButtons.OK, DialogResult.OK, DialogResult.Yes))
                 Return
             End If
-            ' Taken off the list before it runs: what it opens runs a nested loop that ticks too.
+            ' The action runs after this tick: Mono does not tick a timer again inside its own
+            ' tick, and what the action opens (a message box) must be answered by a later tick.
             Dim i = actions.FindIndex(Function(a) a.Key.IsInstanceOfType(f))
             If i >= 0 Then
                 Dim action = actions(i).Value
                 actions.RemoveAt(i)
                 handled.Add(f)
-                action(f)
-                ' A dialog that the action closed may be shown again before the next tick.
-                If Not f.Visible Then handled.Remove(f)
+                ' A dialog that the action closes may be shown again before the next tick.
+                AddHandler f.FormClosed, Sub() handled.Remove(f)
+                f.BeginInvoke(action, f)
                 Return
             End If
         Next
