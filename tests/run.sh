@@ -6,7 +6,7 @@ cd "$(dirname "$0")/.."
 dotnet build tests/rakuraku.Tests -c Release -nologo -v q
 out=tests/rakuraku.Tests/bin/Release/net48
 runner=$(ls -d ~/.nuget/packages/nunit.consolerunner/3.16.3/tools)/nunit3-console.exe
-export MONO_IOMAP=all
+export MONO_IOMAP=all MONO_BROWSER_ENGINE=webkit
 set +e
 timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$out/rakuraku.Tests.dll" --noresult --labels=Before "$@" | tee /tmp/rakuraku-tests.log
 set -e

@@ -29,7 +29,8 @@ Namespace Mono.WebKit
         Private host As System.Windows.Forms.WebBrowser
         Private view As FlowLayoutPanel
         Private ReadOnly doc As New Document()
-        Private ReadOnly cookies As New CookieContainer()
+        ' Shared by every browser window of the program, as IE shares its cookies.
+        Private Shared ReadOnly cookies As New CookieContainer()
         Private ReadOnly history As New List(Of Request)
         Private index As Integer = -1
         Private serial As Integer
@@ -291,6 +292,14 @@ Namespace Mono.WebKit
             If index >= 0 Then Start(history(index), False)
         End Sub
         Public Sub Reload(opt As ReloadOption) Implements INavigation.Reload
+            ' Mono's Control.OnEnabledChanged calls Refresh(), which WebBrowser overrides to reload:
+            ' every modal dialog (it disables the other windows) would reload, and post again, each
+            ' page. Only a Refresh that the program asks for reloads; the page that Refresh cleared
+            ' is made readable again.
+            If New Diagnostics.StackTrace().GetFrames().Any(Function(f) f.GetMethod().Name = "OnEnabledChanged") Then
+                SetDocumentReady(True)
+                Return
+            End If
             Reload()
         End Sub
         Public ReadOnly Property CanGoBack As Boolean Implements INavigation.CanGoBack
