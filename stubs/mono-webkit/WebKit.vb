@@ -36,6 +36,7 @@ Namespace Mono.WebKit
         Private serial As Integer
         Private navigating As WebBrowserNavigatingEventArgs
         Private couldGoBack, couldGoForward As Boolean
+        Private ReadOnly fields As New List(Of KeyValuePair(Of Control, Element))
 
         Public Sub New()
             AddHandler doc.Invoked, AddressOf OnInvoked
@@ -114,6 +115,11 @@ Namespace Mono.WebKit
             RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(req.Url.AbsoluteUri))
             Render()
             RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(req.Url.AbsoluteUri))
+            ' The fields show what the program filled in when the page completed.
+            For Each f In fields
+                If f.Key.IsDisposed Then Continue For
+                If TypeOf f.Key Is ComboBox Then DirectCast(f.Key, ComboBox).SelectedItem = f.Value.GetAttribute("value") Else f.Key.Text = f.Value.GetAttribute("value")
+            Next
             ' Mono's WebBrowser never raises CanGoBackChanged/CanGoForwardChanged itself.
             If CanGoBack <> couldGoBack Then
                 couldGoBack = CanGoBack
@@ -188,7 +194,7 @@ Namespace Mono.WebKit
         End Sub
 
         Private Sub Submit(form As Element, button As Element)
-            Dim fields As New List(Of String)
+            Dim pairs As New List(Of String)
             For Each e In form.Descendants()
                 Dim name = e.GetAttribute("name"), type = e.GetAttribute("type").ToLowerInvariant()
                 If name = "" OrElse e.HasAttribute("disabled") Then Continue For
@@ -199,9 +205,9 @@ Namespace Mono.WebKit
                 ElseIf e.Tag <> "input" AndAlso e.Tag <> "select" AndAlso e.Tag <> "textarea" Then
                     Continue For
                 End If
-                fields.Add(WebUtility.UrlEncode(name) & "=" & WebUtility.UrlEncode(e.GetAttribute("value")))
+                pairs.Add(WebUtility.UrlEncode(name) & "=" & WebUtility.UrlEncode(e.GetAttribute("value")))
             Next
-            Dim data = String.Join("&", fields)
+            Dim data = String.Join("&", pairs)
             Dim action As New Uri(New Uri(doc.Url), form.GetAttribute("action"))
             If form.GetAttribute("method").Equals("post", StringComparison.OrdinalIgnoreCase) Then
                 Start(New Request With {.Url = action, .Method = "POST", .Body = data}, True)
@@ -228,6 +234,7 @@ Namespace Mono.WebKit
             For Each c In view.Controls.Cast(Of Control)().ToList()
                 c.Dispose()
             Next
+            fields.Clear()
             view.Controls.Add(New Label With {.Text = doc.Title, .AutoSize = True, .Font = New Font(view.Font, FontStyle.Bold)})
             Dim sb As New StringBuilder()
             RenderNode(DirectCast(doc.Body, Element), sb)
@@ -243,6 +250,12 @@ Namespace Mono.WebKit
             End If
             Select Case e.Tag
                 Case "script", "style", "title", "head"
+                    Return
+                Case "input", "textarea", "select"
+                    If e.GetAttribute("type") <> "hidden" Then
+                        Flush(sb)
+                        view.Controls.Add(Field(e))
+                    End If
                     Return
                 Case "a"
                     If e.HasAttribute("href") Then
@@ -261,6 +274,29 @@ Namespace Mono.WebKit
             Next
             If block Then Flush(sb)
         End Sub
+
+        ' A form field that the user can fill in, bound to its element; a submit is a button.
+        Private Function Field(e As Element) As Control
+            Dim type = e.GetAttribute("type").ToLowerInvariant()
+            If type = "submit" OrElse type = "button" Then
+                Dim button As New Button With {.Text = e.GetAttribute("value"), .AutoSize = True}
+                AddHandler button.Click, Sub() OnInvoked(e)
+                Return button
+            End If
+            Dim shown As Control
+            If e.Tag = "select" Then
+                Dim box As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 80}
+                box.Items.AddRange(e.Options().Select(Function(o) o.GetAttribute("value")).ToArray())
+                AddHandler box.SelectedIndexChanged, Sub() e.SetAttribute("value", CStr(box.SelectedItem))
+                shown = box
+            Else
+                Dim text As New TextBox With {.Width = If(e.Tag = "textarea", 480, 240), .PasswordChar = If(type = "password", "*"c, ChrW(0))}
+                AddHandler text.TextChanged, Sub() e.SetAttribute("value", text.Text)
+                shown = text
+            End If
+            fields.Add(New KeyValuePair(Of Control, Element)(shown, e))
+            Return shown
+        End Function
 
         Private Sub Flush(sb As StringBuilder)
             Dim text = Regex.Replace(sb.ToString(), "\s+", " ").Trim()
