@@ -31,6 +31,12 @@ Namespace Mono.WebKit
 
         Public Sub New(serverType As Type)
             MyBase.New(serverType)
+            ' Mono's remoting wrapper skips Invoke and runs the called (bodiless) interface method
+            ' itself when a context-bound proxy's target context is the thread's. This proxy's was
+            ' Nothing, as is the finalizer thread's when the program ends, so a WebBrowser finalized
+            ' then threw BadImageFormatException (exit code 255). A context of its own that no
+            ' thread runs in sends every call through Invoke.
+            GetType(RealProxy).GetField("_targetContext", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Me, New Contexts.Context())
         End Sub
 
         Public Overrides Function Invoke(msg As IMessage) As IMessage
