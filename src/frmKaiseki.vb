@@ -32,7 +32,7 @@ Public Class frmKaiseki
 
     Private Sub frmKaiseki_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         webMain.Height = Me.Height - webMain.Top - 50
-        webMain.Width = Me.Width + webMain.Left - 30
+        webMain.Width = Me.Width - webMain.Left - 30
     End Sub
 
     Private Sub webMain_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles webMain.DocumentCompleted
@@ -161,7 +161,6 @@ Case4:
         strGet_price(intPageWork) = webMain.Document.GetElementsByTagName("input")("price").GetAttribute("value")
         Try
             strGet_point(intPageWork) = webMain.Document.GetElementsByTagName("select")("point_rate").GetAttribute("value")
-            strGet_point(intPageWork) = "0"
         Catch ex As Exception
             strGet_point(intPageWork) = "?"
         End Try

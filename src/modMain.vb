@@ -161,11 +161,13 @@ Module modMain
         Do While intStart > 0
 
             intPrevEnd = intStart + strSt.Length - 1
-            intEnd = InStr(intPrevEnd, strString, strEd)
+            '終止文字は開始文字の後から探し、次の開始文字は終止文字の後から探す
+            intEnd = InStr(intPrevEnd + 1, strString, strEd)
+            If intEnd = 0 Then Exit Do
             ReDim Preserve strGetString(intSLen)
             strGetString(intSLen) = Trim(strString.Substring(intPrevEnd, intEnd - intPrevEnd - 1))
             intSLen += 1
-            intStart = InStr(intPrevEnd, strString, strSt)
+            intStart = InStr(intEnd + strEd.Length, strString, strSt)
             blnRC = True
         Loop
 

@@ -220,6 +220,15 @@ Public Class WebTests
 
     <Test>
     Public Sub FetchWritesSyouhinCsvForEachCondition()
+        ' funGetStrings cuts the result pages: each text between a start and an end marker, once.
+        Dim found = {""}
+        Assert.IsFalse(funGetStrings("x [a", "[", "]", found))
+        Assert.IsTrue(Threading.Tasks.Task.Run(Sub() funGetStrings("say 'hi' ok", "'", "'", found)).Wait(5000), "funGetStrings did not end")
+        Assert.AreEqual({"hi"}, found)
+        found = {""}
+        Assert.IsTrue(funGetStrings("[a] [b] [c", "[", "]", found))
+        Assert.AreEqual({"a", "b"}, found)
+
         Login()
         File.WriteAllText(UI.ProgramFile(pubSyouhinFileName), "old,古い,1,0,0,-,-,-,-,-,-,-,-" & vbCrLf)
         main.btnSyouhin.PerformClick()
@@ -227,7 +236,7 @@ Public Class WebTests
         StringAssert.Contains("取得した商品は36件", UI.LastMessage())
         Dim all = Csv()
         Assert.AreEqual(36, all.Length)
-        Assert.AreEqual("sk-001,国産りんご 5kg 家庭用,1980,0,0,-,-,-,-,-,-,-,-", all(0))
+        Assert.AreEqual("sk-001,国産りんご 5kg 家庭用,1980,0,1,-,-,-,-,-,-,-,-", all(0))
         Assert.AreEqual("sk-006,博多明太子 300g,3980,0,?,-,-,-,-,-,-,-,-", all(5))
         Assert.AreEqual("sk-036", all(35).Split(","c)(0))
         Assert.AreEqual(36, f.dgvMain.Rows.Count)
