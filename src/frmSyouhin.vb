@@ -147,70 +147,74 @@ Public Class frmSyouhin
         f_no = 1
 
         Dim intI As Integer
-        For intI = 0 To dgvMain.Rows.Count - 1
-            strLine = ""
+        Try
+            For intI = 0 To dgvMain.Rows.Count - 1
+                strLine = ""
 
-            strLine = strLine & dgvMain.Rows(intI).Cells(2).Value & ","
-            strLine = strLine & dgvMain.Rows(intI).Cells(3).Value & ","
-            strLine = strLine & Replace(CStr(dgvMain.Rows(intI).Cells(4).Value), ",", "") & ","
-            strLine = strLine & IIf(dgvMain.Rows(intI).Cells(1).Value = True, "1", "0") & ","
+                strLine = strLine & dgvMain.Rows(intI).Cells(2).Value & ","
+                strLine = strLine & dgvMain.Rows(intI).Cells(3).Value & ","
+                strLine = strLine & Replace(CStr(dgvMain.Rows(intI).Cells(4).Value), ",", "") & ","
+                strLine = strLine & IIf(dgvMain.Rows(intI).Cells(1).Value = True, "1", "0") & ","
 
-            Select Case dgvMain.Rows(intI).Cells(5).Value
-                Case "2倍"
-                    strLine = strLine & "2,"
-                Case "3倍"
-                    strLine = strLine & "3,"
-                Case "4倍"
-                    strLine = strLine & "4,"
-                Case "5倍"
-                    strLine = strLine & "5,"
-                Case "6倍"
-                    strLine = strLine & "6,"
-                Case "7倍"
-                    strLine = strLine & "7,"
-                Case "8倍"
-                    strLine = strLine & "8,"
-                Case "9倍"
-                    strLine = strLine & "9,"
-                Case "10倍"
-                    strLine = strLine & "10,"
-                Case "変倍済み"
-                    strLine = strLine & "?,"
-                Case Else
-                    strLine = strLine & "0,"
-            End Select
+                Select Case dgvMain.Rows(intI).Cells(5).Value
+                    Case "2倍"
+                        strLine = strLine & "2,"
+                    Case "3倍"
+                        strLine = strLine & "3,"
+                    Case "4倍"
+                        strLine = strLine & "4,"
+                    Case "5倍"
+                        strLine = strLine & "5,"
+                    Case "6倍"
+                        strLine = strLine & "6,"
+                    Case "7倍"
+                        strLine = strLine & "7,"
+                    Case "8倍"
+                        strLine = strLine & "8,"
+                    Case "9倍"
+                        strLine = strLine & "9,"
+                    Case "10倍"
+                        strLine = strLine & "10,"
+                    Case "変倍済み"
+                        strLine = strLine & "?,"
+                    Case Else
+                        strLine = strLine & "0,"
+                End Select
 
-            Dim tmp As String = CStr(dgvMain.Rows(intI).Cells(6).Value)
-            ' This is the text built at load from a line with all eight parts "-". It is written
-            ' back as eight "-" fields.
-            If tmp = "-/-/-/-～-/-/-/-" Then
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-,"
-                strLine = strLine & "-"
-            Else
-                ' The offsets assume the fixed layout built at load: four parts per side, 4/2/2/2
-                ' characters wide, split by "/" and "～", 27 characters in all. Fields of any other
-                ' width are cut or shifted.
-                strLine = strLine & tmp.Substring(0, 4) & ","
-                strLine = strLine & tmp.Substring(5, 2) & ","
-                strLine = strLine & tmp.Substring(8, 2) & ","
-                strLine = strLine & tmp.Substring(11, 2) & ","
-                strLine = strLine & tmp.Substring(14, 4) & ","
-                strLine = strLine & tmp.Substring(19, 2) & ","
-                strLine = strLine & tmp.Substring(22, 2) & ","
-                strLine = strLine & tmp.Substring(25, 2)
-            End If
+                Dim tmp As String = CStr(dgvMain.Rows(intI).Cells(6).Value)
+                ' This is the text built at load from a line with all eight parts "-". It is written
+                ' back as eight "-" fields.
+                If tmp = "-/-/-/-～-/-/-/-" Then
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-,"
+                    strLine = strLine & "-"
+                Else
+                    ' The text built at load: four parts per side split by "/", and "～" between the
+                    ' sides. Each part is written as it stands, whatever its width; a missing part is
+                    ' written empty, so the line keeps its 13 fields.
+                    Dim strKikan() As String = tmp.Split("/"c, "～"c)
+                    ReDim Preserve strKikan(7)
+                    strLine = strLine & strKikan(0) & ","
+                    strLine = strLine & strKikan(1) & ","
+                    strLine = strLine & strKikan(2) & ","
+                    strLine = strLine & strKikan(3) & ","
+                    strLine = strLine & strKikan(4) & ","
+                    strLine = strLine & strKikan(5) & ","
+                    strLine = strLine & strKikan(6) & ","
+                    strLine = strLine & strKikan(7)
+                End If
 
-            PrintLine(1, strLine)
+                PrintLine(1, strLine)
 
-        Next
-
-        FileClose(1)
+            Next
+        Finally
+            FileClose(1)
+        End Try
 
         MsgBox("編集内容を保存しました。", MsgBoxStyle.Information, Me.Text)
         blnKoushinFlag = False

@@ -132,17 +132,18 @@ Public Class frmTekiyou
                     End Select
                     '変倍期間取得
                     timeperiodText = frmSyouhin.dgvMain.Rows(intRowIndex).Cells(6).Value
-                    ' The period text is read at fixed offsets: start year 0-3, month 5-6, day
-                    ' 8-9, hour 11-12, and the end fields the same pattern shifted by 14. Text
-                    ' shorter than 27 characters throws here.
-                    webMain.Document.GetElementsByTagName("select")("point_stime_year").SetAttribute("value", timeperiodText.Substring(0, 4))
-                    webMain.Document.GetElementsByTagName("select")("point_stime_month").SetAttribute("value", timeperiodText.Substring(5, 2))
-                    webMain.Document.GetElementsByTagName("select")("point_stime_day").SetAttribute("value", timeperiodText.Substring(8, 2))
-                    webMain.Document.GetElementsByTagName("select")("point_stime_hour").SetAttribute("value", timeperiodText.Substring(11, 2))
-                    webMain.Document.GetElementsByTagName("select")("point_etime_year").SetAttribute("value", timeperiodText.Substring(14, 4))
-                    webMain.Document.GetElementsByTagName("select")("point_etime_month").SetAttribute("value", timeperiodText.Substring(19, 2))
-                    webMain.Document.GetElementsByTagName("select")("point_etime_day").SetAttribute("value", timeperiodText.Substring(22, 2))
-                    webMain.Document.GetElementsByTagName("select")("point_etime_hour").SetAttribute("value", timeperiodText.Substring(25, 2))
+                    ' The period text holds four parts per side split by "/", and "～" between the
+                    ' sides: start year, month, day, hour, then the end's. A missing part is Nothing.
+                    Dim strKikan() As String = timeperiodText.Split("/"c, "～"c)
+                    ReDim Preserve strKikan(7)
+                    webMain.Document.GetElementsByTagName("select")("point_stime_year").SetAttribute("value", strKikan(0))
+                    webMain.Document.GetElementsByTagName("select")("point_stime_month").SetAttribute("value", strKikan(1))
+                    webMain.Document.GetElementsByTagName("select")("point_stime_day").SetAttribute("value", strKikan(2))
+                    webMain.Document.GetElementsByTagName("select")("point_stime_hour").SetAttribute("value", strKikan(3))
+                    webMain.Document.GetElementsByTagName("select")("point_etime_year").SetAttribute("value", strKikan(4))
+                    webMain.Document.GetElementsByTagName("select")("point_etime_month").SetAttribute("value", strKikan(5))
+                    webMain.Document.GetElementsByTagName("select")("point_etime_day").SetAttribute("value", strKikan(6))
+                    webMain.Document.GetElementsByTagName("select")("point_etime_hour").SetAttribute("value", strKikan(7))
 
                 End If
 

@@ -31,11 +31,11 @@ Public Class SyouhinTests
         Next
     End Sub
 
-    Private Function Sample() As frmSyouhin
-        Return Open("a-001,赤いりんご,12345,1,0,-,-,-,-,-,-,-,-",
-                    "b-002,青いバナナ,800,0,5",
-                    "c-003,黄色いレモン,1500,0,3," & Period,
-                    "d-004,緑のメロン,9800,1,?,-,-,-,-,-,-,-,-")
+    Private Function Sample(ParamArray more() As String) As frmSyouhin
+        Return Open({"a-001,赤いりんご,12345,1,0,-,-,-,-,-,-,-,-",
+                     "b-002,青いバナナ,800,0,5",
+                     "c-003,黄色いレモン,1500,0,3," & Period,
+                     "d-004,緑のメロン,9800,1,?,-,-,-,-,-,-,-,-"}.Concat(more).ToArray())
     End Function
 
     <Test>
@@ -60,18 +60,20 @@ Public Class SyouhinTests
 
     <Test>
     Public Sub SaveWritesTheGridBackSoThatItLoadsTheSame()
-        Dim f = Sample()
-        Dim before = Enumerable.Range(0, 4).Select(Function(i) Row(i)).ToList()
+        ' the last row's period is filled in part only
+        Dim f = Sample("e-005,白い桃,700,0,2,2027,01,02,03,-,-,-,-")
+        Dim before = Enumerable.Range(0, 5).Select(Function(i) Row(i)).ToList()
         f.btnHozon.PerformClick()
         StringAssert.Contains("保存しました", UI.LastMessage())
         Assert.AreEqual({"a-001,赤いりんご,12345,1,0,-,-,-,-,-,-,-,-",
                          "b-002,青いバナナ,800,0,0,-,-,-,-,-,-,-,-",
                          "c-003,黄色いレモン,1500,0,3," & Period,
-                         "d-004,緑のメロン,9800,1,?,-,-,-,-,-,-,-,-"}, File.ReadAllLines(UI.ProgramFile(pubSyouhinFileName)))
+                         "d-004,緑のメロン,9800,1,?,-,-,-,-,-,-,-,-",
+                         "e-005,白い桃,700,0,2,2027,01,02,03,-,-,-,-"}, File.ReadAllLines(UI.ProgramFile(pubSyouhinFileName)))
         f.Close()
         Program.Forms.frmSyouhin.Show()
         grid = Program.Forms.frmSyouhin.dgvMain
-        Assert.AreEqual(before, Enumerable.Range(0, 4).Select(Function(i) Row(i)).ToList())
+        Assert.AreEqual(before, Enumerable.Range(0, 5).Select(Function(i) Row(i)).ToList())
     End Sub
 
     <Test>

@@ -281,7 +281,8 @@ Public Class WebTests
             "sk-001,国産りんご 5kg 家庭用【送料無料】,1980,1,3," & s.ToString("yyyy,MM,dd,HH") & "," & e.ToString("yyyy,MM,dd,HH"),
             "sk-002,有機バナナ 1房,580,0,0,-,-,-,-,-,-,-,-",
             "sk-003,静岡県産 深蒸し緑茶 100g ★,1080,1,0,-,-,-,-,-,-,-,-",
-            "sk-004,北海道産 じゃがいも 10kg,3280,1,0,-,-,-,-,-,-,-,-"})
+            "sk-004,北海道産 じゃがいも 10kg,3280,1,0,-,-,-,-,-,-,-,-",
+            "sk-005,讃岐うどん 6人前,1200,1,2," & s.ToString("yyyy,MM,dd,HH") & ",-,-,-,-"})
         main.btnSyouhin.PerformClick()
         Return Program.Forms.frmSyouhin
     End Function
@@ -294,11 +295,13 @@ Public Class WebTests
         f.btnJikkou.PerformClick()
         Assert.IsTrue(UI.Pump(Function() UI.LastMessage().Contains("適用が完了しました"), 30), String.Join(" | ", UI.Messages) & " / " & String.Join(" | ", output) & " / " & Program.Forms.frmTekiyou.webMain.DocumentTitle & Program.Forms.frmTekiyou.lblInfo.Text & Program.Forms.frmTekiyou.Visible)
         Dim lines = Changes("CHANGE")
-        Assert.AreEqual(3, lines.Count, String.Join(vbLf, lines))
+        Assert.AreEqual(4, lines.Count, String.Join(vbLf, lines))
         Assert.AreEqual("CHANGE sk-001 name=国産りんご 5kg 家庭用【送料無料】 rate=3 period=" & s.ToString("yyyy/MM/dd HH:00:00") & "～" &
                         s.AddDays(3).ToString("yyyy/MM/dd HH:59:59"), lines(0))
         StringAssert.StartsWith("CHANGE sk-003 name=静岡県産 深蒸し緑茶 100g ★ rate=1", lines(1))
         StringAssert.StartsWith("CHANGE sk-004 ", lines(2))
+        ' a period filled in part is sent as it stands
+        StringAssert.StartsWith("CHANGE sk-005 name=讃岐うどん 6人前 rate=2 ", lines(3))
     End Sub
 
     <Test>
