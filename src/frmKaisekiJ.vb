@@ -20,7 +20,7 @@ Public Class frmKaisekiJ
                 Exit Sub
             End If
 
-            If txtString.Text.Length = 1 Then
+            If Trim(txtString.Text).Length = 1 Then
                 MsgBox("抽出文字が１文字です。" & vbCrLf & _
                        "抽出に使いたい文字は２文字以上を入力してください。", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, Me.Text)
                 Exit Sub

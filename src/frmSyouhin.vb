@@ -131,7 +131,7 @@ Public Class frmSyouhin
 
     Private Sub frmSyouhin_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         dgvMain.Height = Me.Height - dgvMain.Top - 50
-        dgvMain.Width = Me.Width + dgvMain.Left - 20
+        dgvMain.Width = Me.Width - dgvMain.Left - 20
         btnModoru.Left = Me.Width - btnModoru.Width - 30
     End Sub
 
