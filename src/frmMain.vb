@@ -25,7 +25,7 @@ Public Class frmMain
     End Sub
 
 
-    Private Sub Form1_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub frmMain_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         ' For example, a form 700 high with the browser at Top 69 gives a height of 581.
         webMain.Height = Me.Height - webMain.Top - 50
         ' For example, a form 1172 wide with Left 12 gives a width of 1134.
@@ -208,10 +208,10 @@ Public Class frmMain
         Me.Close()
     End Sub
 
-    Private Sub tsmSet_Click(sender As Object, e As EventArgs) Handles tsmMenu1.Click
+    Private Sub tsmMenu1_Click(sender As Object, e As EventArgs) Handles tsmMenu1.Click
     End Sub
 
-    Private Sub tsmSet_Click_1(sender As Object, e As EventArgs) Handles tsmSet.Click
+    Private Sub tsmSet_Click(sender As Object, e As EventArgs) Handles tsmSet.Click
         'frmログイン設定へ遷移
         frmSet.ShowDialog()
 
@@ -228,17 +228,17 @@ Public Class frmMain
         webMain.Navigate("https://mainmenu.rms.rakuten.co.jp/")
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnSyouhinIchiran.Click
+    Private Sub btnSyouhinIchiran_Click(sender As Object, e As EventArgs) Handles btnSyouhinIchiran.Click
         ' pubShop_bid is set only when the main menu is parsed, so before that the parameter is
         ' empty.
         webMain.Navigate("https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI00_001_005&shop_bid=" + pubShop_bid)
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnCyuumonIchiran.Click
+    Private Sub btnCyuumonIchiran_Click(sender As Object, e As EventArgs) Handles btnCyuumonIchiran.Click
         webMain.Navigate("https://order.rms.rakuten.co.jp/rms/mall/order/rb/vc?__event=BO01_001_001&status_id=1")
     End Sub
 
-    Private Sub btnKokyaku_Click(sender As Object, e As EventArgs) Handles btnKokyakuIchiran.Click
+    Private Sub btnKokyakuIchiran_Click(sender As Object, e As EventArgs) Handles btnKokyakuIchiran.Click
         webMain.Navigate("https://rdatatool.rms.rakuten.co.jp/rdreport/?app=customer_list")
     End Sub
 

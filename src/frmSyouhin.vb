@@ -106,7 +106,7 @@ Public Class frmSyouhin
 
     End Sub
 
-    Private Sub funSyouhin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmSyouhin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If System.IO.File.Exists(Application.StartupPath & "\" & pubSyouhinFileName) Then
             funGetCsv()
@@ -135,7 +135,7 @@ Public Class frmSyouhin
         btnModoru.Left = Me.Width - btnModoru.Width - 30
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnHozon.Click
+    Private Sub btnHozon_Click(sender As Object, e As EventArgs) Handles btnHozon.Click
 
         Dim strPath As String
         Dim strLine As String
@@ -221,7 +221,7 @@ Public Class frmSyouhin
 
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnJikkou.Click
+    Private Sub btnJikkou_Click(sender As Object, e As EventArgs) Handles btnJikkou.Click
         Dim intI As Integer
 
         Dim cnt As Integer
