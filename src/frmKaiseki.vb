@@ -201,11 +201,8 @@ Case4:
     Private Function funSaveCsv() As Boolean
         Dim strFile As String
         Dim strMsg As String
-        Dim intFileNo As Short
-        intFileNo = 0
         strFile = Application.StartupPath & "\" & pubSyouhinFileName
         FileOpen(1, strFile, OpenMode.Output)
-        intFileNo = 1
         For intCnt = 0 To strGetString.GetUpperBound(0)
             strMsg = ""
             strMsg = strMsg & strGetString(intCnt) & ","

@@ -55,7 +55,6 @@ Public Class frmPoint
     End Sub
 
     Private Sub btnKettei_Click(sender As Object, e As EventArgs) Handles btnKettei.Click
-        Dim bolLoop As Boolean = False
         Dim strBuf As String
         Dim dt As DateTime
 

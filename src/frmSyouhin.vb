@@ -8,17 +8,14 @@ Public Class frmSyouhin
 
         Dim strPath As String
         Dim strLine As String
-        Dim f_no As Short
         funGetCsv = False
 
-        f_no = 0
         dgvMain.Rows.Clear()
         strPath = Application.StartupPath & "\" & pubSyouhinFileName
 
         ' File number 1 is also used by the save handler. It must be closed before the next
         ' FileOpen(1).
         FileOpen(1, strPath, OpenMode.Input)
-        f_no = 1
 
         Dim i As Integer = 0
         While Not EOF(1)
@@ -29,8 +26,7 @@ Public Class frmSyouhin
             r.CreateCells(dgvMain)
 
             With r
-                Dim tmp As String = strLine
-                Dim s() As String = tmp.Split(","c)
+                Dim s() As String = strLine.Split(","c)
                 ' Lines with five or fewer fields are padded to the full 13. They get point code
                 ' "0" (shown as 指定なし) and "-" for each period part.
                 If s.GetUpperBound(0) <= 4 Then
@@ -139,12 +135,10 @@ Public Class frmSyouhin
 
         Dim strPath As String
         Dim strLine As String
-        Dim f_no As Short = 0
 
         strPath = Application.StartupPath & "\" & pubSyouhinFileName
         ' Output mode rewrites the whole file from the grid rows.
         FileOpen(1, strPath, OpenMode.Output)
-        f_no = 1
 
         Dim intI As Integer
         Try
@@ -181,10 +175,10 @@ Public Class frmSyouhin
                         strLine = strLine & "0,"
                 End Select
 
-                Dim tmp As String = CStr(dgvMain.Rows(intI).Cells(6).Value)
+                Dim strKikanText As String = CStr(dgvMain.Rows(intI).Cells(6).Value)
                 ' This is the text built at load from a line with all eight parts "-". It is written
                 ' back as eight "-" fields.
-                If tmp = "-/-/-/-～-/-/-/-" Then
+                If strKikanText = "-/-/-/-～-/-/-/-" Then
                     strLine = strLine & "-,"
                     strLine = strLine & "-,"
                     strLine = strLine & "-,"
@@ -197,7 +191,7 @@ Public Class frmSyouhin
                     ' The text built at load: four parts per side split by "/", and "～" between the
                     ' sides. Each part is written as it stands, whatever its width; a missing part is
                     ' written empty, so the line keeps its 13 fields.
-                    Dim strKikan() As String = tmp.Split("/"c, "～"c)
+                    Dim strKikan() As String = strKikanText.Split("/"c, "～"c)
                     ReDim Preserve strKikan(7)
                     strLine = strLine & strKikan(0) & ","
                     strLine = strLine & strKikan(1) & ","

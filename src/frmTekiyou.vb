@@ -28,13 +28,8 @@ Public Class frmTekiyou
     ''' 適用中の状態表示
     ''' </summary>
     Private Function funDispInfo() As Boolean
-        Dim blnRet As Boolean
-        blnRet = False
-
         lblInfo.Text = "適用実行中　" & intKoushinKensuu & "/" & intRowCount & "件目　処理中の商品→" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(2).Value & "　" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(3).Value
-        blnRet = True
-
-        Return blnRet
+        Return True
     End Function
 
     Private Sub frmTekiyou_Load(sender As Object, e As EventArgs) Handles MyBase.Load
