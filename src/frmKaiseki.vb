@@ -162,7 +162,7 @@ Case4:
         Try
             strGet_point(intPageWork) = webMain.Document.GetElementsByTagName("select")("point_rate").GetAttribute("value")
         Catch ex As Exception
-            strGet_point(intPageWork) = "?"
+            strGet_point(intPageWork) = conSYOUHIN_POINT_HENKOUZUMI_KUBUN
         End Try
         strGet_point_SY(intPageWork) = "-"
         strGet_point_SM(intPageWork) = "-"

@@ -247,15 +247,15 @@ Public Class frmPoint
         For Each r In frmSyouhin.dgvMain.SelectedRows
             ' Rows already marked 変倍済み are skipped. Per the form's warning, an applied multiplier
             ' cannot be changed until its period ends.
-            If frmSyouhin.dgvMain.Rows(r.Index).Cells(5).Value <> "変倍済み" Then
-                frmSyouhin.dgvMain.Rows(r.Index).Cells(5).Value = lstPoint.SelectedItem
+            If frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_POINT).Value <> conSYOUHIN_POINT_HENKOUZUMI_NAME Then
+                frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_POINT).Value = lstPoint.SelectedItem
                 ' Within each side the hour is separated by "/", and "～" separates the start from
                 ' the end. With "指定なし" the cell becomes "-/-/-/-～-/-/-/-".
-                frmSyouhin.dgvMain.Rows(r.Index).Cells(6).Value = cboSY.Text + "/" + cboSM.Text + "/" + cboSD.Text + "/" + cboSH.Text + _
+                frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_POINT_KIKAN).Value = cboSY.Text + "/" + cboSM.Text + "/" + cboSD.Text + "/" + cboSH.Text + _
                                                                   "～" + _
                                                                   cboEY.Text + "/" + cboEM.Text + "/" + cboED.Text + "/" + cboEH.Text
-                frmSyouhin.dgvMain.Rows(r.Index).Cells(5).Style.ForeColor = Color.OrangeRed
-                frmSyouhin.dgvMain.Rows(r.Index).Cells(6).Style.ForeColor = Color.OrangeRed
+                frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_POINT).Style.ForeColor = Color.OrangeRed
+                frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_POINT_KIKAN).Style.ForeColor = Color.OrangeRed
             End If
         Next
 

@@ -42,41 +42,41 @@ Public Class frmSyouhin
                     s(11) = "-"
                     s(12) = "-"
                 End If
-                .Cells(0).Value = i
-                .Cells(2).Value = s(0)
-                .Cells(3).Value = s(1)
+                .Cells(conSYOUHIN_NO).Value = i
+                .Cells(conSYOUHIN_KANRI_ID).Value = s(0)
+                .Cells(conSYOUHIN_MEI).Value = s(1)
                 ' The price is shown with group separators, for example 12345 as "12,345". Saving
                 ' strips the commas so the field splits again.
-                .Cells(4).Value = String.Format("{0:###,###,##0}", CInt(s(2)))
-                .Cells(1).Value = IIf(s(3) = "1", True, False)
+                .Cells(conSYOUHIN_HANBAIKAKAKU).Value = String.Format("{0:###,###,##0}", CInt(s(2)))
+                .Cells(conSYOUHIN_TEKIYOU).Value = IIf(s(3) = "1", True, False)
 
                 ' This mapping and the one in the save handler must stay inverse. Unknown codes
                 ' show as 指定なし and are saved as "0", so they are lost after one save.
                 Select Case s(4)
                     Case "2"
-                        .Cells(5).Value = "2倍"
+                        .Cells(conSYOUHIN_POINT).Value = "2倍"
                     Case "3"
-                        .Cells(5).Value = "3倍"
+                        .Cells(conSYOUHIN_POINT).Value = "3倍"
                     Case "4"
-                        .Cells(5).Value = "4倍"
+                        .Cells(conSYOUHIN_POINT).Value = "4倍"
                     Case "5"
-                        .Cells(5).Value = "5倍"
+                        .Cells(conSYOUHIN_POINT).Value = "5倍"
                     Case "6"
-                        .Cells(5).Value = "6倍"
+                        .Cells(conSYOUHIN_POINT).Value = "6倍"
                     Case "7"
-                        .Cells(5).Value = "7倍"
+                        .Cells(conSYOUHIN_POINT).Value = "7倍"
                     Case "8"
-                        .Cells(5).Value = "8倍"
+                        .Cells(conSYOUHIN_POINT).Value = "8倍"
                     Case "9"
-                        .Cells(5).Value = "9倍"
+                        .Cells(conSYOUHIN_POINT).Value = "9倍"
                     Case "10"
-                        .Cells(5).Value = "10倍"
-                    Case "?"
-                        .Cells(5).Value = "変倍済み"
+                        .Cells(conSYOUHIN_POINT).Value = "10倍"
+                    Case conSYOUHIN_POINT_HENKOUZUMI_KUBUN
+                        .Cells(conSYOUHIN_POINT).Value = conSYOUHIN_POINT_HENKOUZUMI_NAME
                     Case Else
-                        .Cells(5).Value = "指定なし"
+                        .Cells(conSYOUHIN_POINT).Value = conSYOUHIN_POINT_SHITEINASHI_NAME
                 End Select
-                .Cells(6).Value = s(5) & "/" & s(6) & "/" & s(7) & "/" & s(8) & "～" & s(9) & "/" & s(10) & "/" & s(11) & "/" & s(12)
+                .Cells(conSYOUHIN_POINT_KIKAN).Value = s(5) & "/" & s(6) & "/" & s(7) & "/" & s(8) & "～" & s(9) & "/" & s(10) & "/" & s(11) & "/" & s(12)
 
 
             End With
@@ -145,12 +145,12 @@ Public Class frmSyouhin
             For intI = 0 To dgvMain.Rows.Count - 1
                 strLine = ""
 
-                strLine = strLine & dgvMain.Rows(intI).Cells(2).Value & ","
-                strLine = strLine & dgvMain.Rows(intI).Cells(3).Value & ","
-                strLine = strLine & Replace(CStr(dgvMain.Rows(intI).Cells(4).Value), ",", "") & ","
-                strLine = strLine & IIf(dgvMain.Rows(intI).Cells(1).Value = True, "1", "0") & ","
+                strLine = strLine & dgvMain.Rows(intI).Cells(conSYOUHIN_KANRI_ID).Value & ","
+                strLine = strLine & dgvMain.Rows(intI).Cells(conSYOUHIN_MEI).Value & ","
+                strLine = strLine & Replace(CStr(dgvMain.Rows(intI).Cells(conSYOUHIN_HANBAIKAKAKU).Value), ",", "") & ","
+                strLine = strLine & IIf(dgvMain.Rows(intI).Cells(conSYOUHIN_TEKIYOU).Value = True, "1", "0") & ","
 
-                Select Case dgvMain.Rows(intI).Cells(5).Value
+                Select Case dgvMain.Rows(intI).Cells(conSYOUHIN_POINT).Value
                     Case "2倍"
                         strLine = strLine & "2,"
                     Case "3倍"
@@ -169,13 +169,13 @@ Public Class frmSyouhin
                         strLine = strLine & "9,"
                     Case "10倍"
                         strLine = strLine & "10,"
-                    Case "変倍済み"
-                        strLine = strLine & "?,"
+                    Case conSYOUHIN_POINT_HENKOUZUMI_NAME
+                        strLine = strLine & conSYOUHIN_POINT_HENKOUZUMI_KUBUN & ","
                     Case Else
                         strLine = strLine & "0,"
                 End Select
 
-                Dim strKikanText As String = CStr(dgvMain.Rows(intI).Cells(6).Value)
+                Dim strKikanText As String = CStr(dgvMain.Rows(intI).Cells(conSYOUHIN_POINT_KIKAN).Value)
                 ' This is the text built at load from a line with all eight parts "-". It is written
                 ' back as eight "-" fields.
                 If strKikanText = "-/-/-/-～-/-/-/-" Then
@@ -221,7 +221,7 @@ Public Class frmSyouhin
         Dim cnt As Integer
         ' Only rows checked in the 適用 column count.
         For intI = 0 To dgvMain.Rows.Count - 1
-            If dgvMain.Rows(intI).Cells(1).Value = True Then
+            If dgvMain.Rows(intI).Cells(conSYOUHIN_TEKIYOU).Value = True Then
                 cnt = cnt + 1
             End If
         Next
@@ -262,7 +262,7 @@ Public Class frmSyouhin
             'manage number click
             If senderGrid.Columns(e.ColumnIndex).Name = "Column2" Then
                 frmSub.Show()
-                strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & dgvMain.Rows(e.RowIndex).Cells(2).Value
+                strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & dgvMain.Rows(e.RowIndex).Cells(conSYOUHIN_KANRI_ID).Value
                 frmSub.webMain.Navigate(strUrl)
             End If
 
@@ -275,13 +275,13 @@ Public Class frmSyouhin
         ' If any selected row is unchecked, every selected row becomes checked. Only when all are
         ' already checked are they all cleared.
         For Each r As DataGridViewRow In dgvMain.SelectedRows
-            If dgvMain.Rows(r.Index).Cells(1).Value = False Then
+            If dgvMain.Rows(r.Index).Cells(conSYOUHIN_TEKIYOU).Value = False Then
                 blnCk = True
                 Exit For
             End If
         Next
         For Each r As DataGridViewRow In dgvMain.SelectedRows
-            dgvMain.Rows(r.Index).Cells(1).Value = blnCk
+            dgvMain.Rows(r.Index).Cells(conSYOUHIN_TEKIYOU).Value = blnCk
         Next
     End Sub
 

@@ -28,7 +28,7 @@ Public Class frmTekiyou
     ''' 適用中の状態表示
     ''' </summary>
     Private Function funDispInfo() As Boolean
-        lblInfo.Text = "適用実行中　" & intKoushinKensuu & "/" & intRowCount & "件目　処理中の商品→" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(2).Value & "　" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(3).Value
+        lblInfo.Text = "適用実行中　" & intKoushinKensuu & "/" & intRowCount & "件目　処理中の商品→" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_KANRI_ID).Value & "　" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_MEI).Value
         Return True
     End Function
 
@@ -42,22 +42,22 @@ Public Class frmTekiyou
 
         '要素数の取得 
         For i As Integer = 0 To frmSyouhin.dgvMain.Rows.Count - 1
-            ' Cells(1) is the apply checkbox; this count is the denominator in the progress text.
-            If frmSyouhin.dgvMain.Rows(i).Cells(1).Value = True Then '適用チェックボックスにチェックが入っている行を加算
+            ' This count is the denominator in the progress text.
+            If frmSyouhin.dgvMain.Rows(i).Cells(conSYOUHIN_TEKIYOU).Value = True Then '適用チェックボックスにチェックが入っている行を加算
                 intRowCount = intRowCount + 1
             End If
         Next
 
         '最初の適用対象のIndexを算出
         For i As Integer = 0 To frmSyouhin.dgvMain.Rows.Count - 1
-            If frmSyouhin.dgvMain.Rows(i).Cells(1).Value = True Then '適用チェックボックスにチェックが入っていたら
+            If frmSyouhin.dgvMain.Rows(i).Cells(conSYOUHIN_TEKIYOU).Value = True Then '適用チェックボックスにチェックが入っていたら
                 intRowIndex = i
                 Exit For
             End If
         Next
         intJyoutai = 1 '実行状態
         'URL作成
-        strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(2).Value
+        strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_KANRI_ID).Value
         'URL
         webMain.Navigate(strUrl)
         ' 1-based number of the item now being processed, shown as e.g. 3/10.
@@ -99,13 +99,13 @@ Public Class frmTekiyou
                 ' case 2.
                 intJyoutai = 2 '取得実行中へ
                 'バリューセット
-                webMain.Document.GetElementsByTagName("textarea")("item_name").SetAttribute("value", frmSyouhin.dgvMain.Rows(intRowIndex).Cells(3).Value)
+                webMain.Document.GetElementsByTagName("textarea")("item_name").SetAttribute("value", frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_MEI).Value)
                 '変倍コントロール
-                If frmSyouhin.dgvMain.Rows(intRowIndex).Cells(5).Value <> "指定なし" And frmSyouhin.dgvMain.Rows(intRowIndex).Cells(5).Value <> "変倍済み" Then
+                If frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_POINT).Value <> conSYOUHIN_POINT_SHITEINASHI_NAME And frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_POINT).Value <> conSYOUHIN_POINT_HENKOUZUMI_NAME Then
                     Dim timeperiodText As String
                     ' A value other than 2倍 to 10倍 leaves point_rate as the page had it, though
                     ' the period is still set.
-                    Select Case (frmSyouhin.dgvMain.Rows(intRowIndex).Cells(5).Value)
+                    Select Case (frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_POINT).Value)
                         Case "2倍"
                             webMain.Document.GetElementsByTagName("select")("point_rate").SetAttribute("value", "2")
                         Case "3倍"
@@ -126,7 +126,7 @@ Public Class frmTekiyou
                             webMain.Document.GetElementsByTagName("select")("point_rate").SetAttribute("value", "10")
                     End Select
                     '変倍期間取得
-                    timeperiodText = frmSyouhin.dgvMain.Rows(intRowIndex).Cells(6).Value
+                    timeperiodText = frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_POINT_KIKAN).Value
                     ' The period text holds four parts per side split by "/", and "～" between the
                     ' sides: start year, month, day, hour, then the end's. A missing part is Nothing.
                     Dim strKikan() As String = timeperiodText.Split("/"c, "～"c)
@@ -151,7 +151,7 @@ Public Class frmTekiyou
                 Dim blnFind As Boolean
                 blnFind = False
                 For i = intRowIndex To frmSyouhin.dgvMain.Rows.Count - 1
-                    If frmSyouhin.dgvMain.Rows(i).Cells(1).Value = True Then '適用チェックボックスにチェックが入っていたら
+                    If frmSyouhin.dgvMain.Rows(i).Cells(conSYOUHIN_TEKIYOU).Value = True Then '適用チェックボックスにチェックが入っていたら
                         intRowIndex = i
                         blnFind = True
                         Exit For
@@ -168,7 +168,7 @@ Public Class frmTekiyou
                     '状態表示
                     funDispInfo()
                     'URL作成
-                    strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(2).Value
+                    strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & frmSyouhin.dgvMain.Rows(intRowIndex).Cells(conSYOUHIN_KANRI_ID).Value
                     'URL
                     webMain.Navigate(strUrl)
                 End If

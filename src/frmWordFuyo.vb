@@ -2,21 +2,21 @@ Option Compare Text
 Public Class frmWordFuyo
     '追加ボタンの処理
     Private Sub btnKettei_Click(sender As Object, e As EventArgs) Handles btnKettei.Click
-        Dim dgv As DataGridViewRow
+        Dim r As DataGridViewRow
 
-        For Each dgv In frmSyouhin.dgvMain.SelectedRows
-            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value = IIf(rdoMae.Checked = True, txtWord.Text, "") & frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value & IIf(rdoUshiro.Checked = True, txtWord.Text, "")
-            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Style.ForeColor = Color.OrangeRed
+        For Each r In frmSyouhin.dgvMain.SelectedRows
+            frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Value = IIf(rdoMae.Checked = True, txtWord.Text, "") & frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Value & IIf(rdoUshiro.Checked = True, txtWord.Text, "")
+            frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Style.ForeColor = Color.OrangeRed
         Next
 
     End Sub
     '除去ボタンの処理
     Private Sub btnJyokyo_Click(sender As Object, e As EventArgs) Handles btnJyokyo.Click
-        Dim dgv As DataGridViewRow
+        Dim r As DataGridViewRow
 
-        For Each dgv In frmSyouhin.dgvMain.SelectedRows
-            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value = Replace(frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Value, txtWord.Text, "")
-            frmSyouhin.dgvMain.Rows(dgv.Index).Cells(3).Style.ForeColor = Color.OrangeRed
+        For Each r In frmSyouhin.dgvMain.SelectedRows
+            frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Value = Replace(frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Value, txtWord.Text, "")
+            frmSyouhin.dgvMain.Rows(r.Index).Cells(conSYOUHIN_MEI).Style.ForeColor = Color.OrangeRed
         Next
     End Sub
     '戻る処理
