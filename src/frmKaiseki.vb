@@ -9,7 +9,7 @@ Public Class frmKaiseki
     '   5  ファイル保存
     Dim intJyoutai As Integer
     Dim strUrl As String
-    Dim strGetString() As String
+    Dim strGet_mng_number() As String
     Dim strGet_item_name() As String
     Dim strGet_price() As String
     Dim strGet_point() As String
@@ -81,12 +81,12 @@ Public Class frmKaiseki
                 intJyoutai = 3
                 ' Only state 2 resets the code list; state 3 passes the same array for each
                 ' further page.
-                ReDim strGetString(0)
+                ReDim strGet_mng_number(0)
                 ' Raw HTML escapes "&" in link targets as "&amp;", so the search pattern must use
                 ' "&amp;" to match, while URLs passed to Navigate use a plain "&".
                 funGetStrings(webMain.DocumentText, "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?" & _
-                              "__event=RI03_001_002&amp;shop_bid=" & pubShop_bid & "&amp;mng_number=", """>", strGetString)
-                If strGetString(0) = "" Then
+                              "__event=RI03_001_002&amp;shop_bid=" & pubShop_bid & "&amp;mng_number=", """>", strGet_mng_number)
+                If strGet_mng_number(0) = "" Then
                     MsgBox("対象となる商品はありませんでした。" & vbCrLf & "検索条件を変えて再度検索してください。", _
                             MsgBoxStyle.Critical, Me.Text)
                     Close()
@@ -115,7 +115,7 @@ Public Class frmKaiseki
                 End If
             Case 3
                 funGetStrings(webMain.DocumentText, "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?" & _
-                              "__event=RI03_001_002&amp;shop_bid=" & pubShop_bid & "&amp;mng_number=", """>", strGetString)
+                              "__event=RI03_001_002&amp;shop_bid=" & pubShop_bid & "&amp;mng_number=", """>", strGet_mng_number)
             Case 4
                 GoTo Case4
             Case Else
@@ -127,24 +127,24 @@ Public Class frmKaiseki
         If intPage < intPageWork Then
             intJyoutai = 4
             intPageWork = 0
-            ' The detail arrays are sized to match strGetString so that one index refers to the
+            ' The detail arrays are sized to match strGet_mng_number so that one index refers to the
             ' same product in every array and in the CSV row.
-            ReDim Preserve strGet_item_name(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_price(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_SY(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_SM(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_SD(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_SH(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_EY(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_EM(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_ED(strGetString.GetUpperBound(0))
-            ReDim Preserve strGet_point_EH(strGetString.GetUpperBound(0))
+            ReDim Preserve strGet_item_name(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_price(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_SY(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_SM(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_SD(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_SH(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_EY(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_EM(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_ED(strGet_mng_number.GetUpperBound(0))
+            ReDim Preserve strGet_point_EH(strGet_mng_number.GetUpperBound(0))
             strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?__event=RI03_001_002&" & _
-                     "shop_bid=" & pubShop_bid & "&mng_number=" & strGetString(0)
+                     "shop_bid=" & pubShop_bid & "&mng_number=" & strGet_mng_number(0)
             ' Opens the first product page; Case4 fills index 0 when it loads.
             webMain.Navigate(strUrl)
-            lblInfo.Text = "商品情報の一覧を取得しました。取得対象の商品は" & (strGetString.GetUpperBound(0) + 1) & "件ありました。"
+            lblInfo.Text = "商品情報の一覧を取得しました。取得対象の商品は" & (strGet_mng_number.GetUpperBound(0) + 1) & "件ありました。"
         Else
             strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?p=" & intPageWork & _
                      "&__event=RI33_001_006&shop_bid=" & pubShop_bid & "&proc_type=page"
@@ -176,7 +176,7 @@ Case4:
 
         ' After the increment, intPageWork is the number of products done, e.g. with 3 codes the
         ' upper bound is 2 and the third product gives 3, ending the loop.
-        If strGetString.GetUpperBound(0) < intPageWork Then
+        If strGet_mng_number.GetUpperBound(0) < intPageWork Then
             intJyoutai = 5
             lblInfo.Text = "商品詳細情報を完了。"
             funSaveCsv()
@@ -187,10 +187,10 @@ Case4:
             Close()
         Else
             strUrl = "https://item.rms.rakuten.co.jp/rms/mall/rsf/item/vc?" & _
-                     "__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & strGetString(intPageWork)
+                     "__event=RI03_001_002&shop_bid=" & pubShop_bid & "&mng_number=" & strGet_mng_number(intPageWork)
             webMain.Navigate(strUrl)
-            lblInfo.Text = "商品詳細情報を取得中。商品は" & intPageWork & "/" & (strGetString.GetUpperBound(0) + 1) & "件目　" & _
-                        "商品管理番号は" & strGetString(intPageWork)
+            lblInfo.Text = "商品詳細情報を取得中。商品は" & intPageWork & "/" & (strGet_mng_number.GetUpperBound(0) + 1) & "件目　" & _
+                        "商品管理番号は" & strGet_mng_number(intPageWork)
         End If
     End Sub
 
@@ -203,9 +203,9 @@ Case4:
         Dim strMsg As String
         strFile = Application.StartupPath & "\" & pubSyouhinFileName
         FileOpen(1, strFile, OpenMode.Output)
-        For intCnt = 0 To strGetString.GetUpperBound(0)
+        For intCnt = 0 To strGet_mng_number.GetUpperBound(0)
             strMsg = ""
-            strMsg = strMsg & strGetString(intCnt) & ","
+            strMsg = strMsg & strGet_mng_number(intCnt) & ","
             strMsg = strMsg & strGet_item_name(intCnt) & ","
             strMsg = strMsg & strGet_price(intCnt) & ","
             strMsg = strMsg & "0" & ","
