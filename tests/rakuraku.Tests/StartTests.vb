@@ -1,4 +1,4 @@
-' Jobs 1, 2 and 9: the start, the login settings and the about dialog.
+' The start, the login settings and the about dialog.
 <TestFixture>
 Public Class StartTests
     <SetUp>

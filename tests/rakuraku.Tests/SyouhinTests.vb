@@ -1,4 +1,4 @@
-' Jobs 10, 12-15 and 18: the product maintenance screen and its tools, on syouhin.csv.
+' The product maintenance screen and its tools, on syouhin.csv.
 <TestFixture>
 Public Class SyouhinTests
     Private Const Period As String = "2027,01,02,03,2027,01,05,04"

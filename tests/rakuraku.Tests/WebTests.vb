@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports System.Net
 Imports System.Net.Sockets
 
-' Jobs 3-8, 11, 16 and 17: the web jobs, through the browser engine stand-in (stubs/mono-webkit)
+' What the program does on RMS, through the browser engine stand-in (stubs/mono-webkit)
 ' and the RMS stand-in (stubs/rms), started on a free loopback port for each test.
 <TestFixture>
 Public Class WebTests
